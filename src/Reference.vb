@@ -4,6 +4,8 @@ Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
 
+Namespace ItemSearch20071025Service
+
 ''' <summary>
 ''' Client proxy for the item search operation. The binding name and namespace must match the
 ''' service description, or the request is not routed to this binding.
@@ -304,3 +306,5 @@ Public Class itemSearchResult
     <System.Xml.Serialization.XmlElementAttribute(Form:=System.Xml.Schema.XmlSchemaForm.Unqualified)>  _
     Public statusMsg As String
 End Class
+
+End Namespace

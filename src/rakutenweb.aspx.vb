@@ -178,8 +178,8 @@ Partial Public Class rakutenweb
                         '配列に格納
                         row = tbl.NewRow()
                         'アフィリエイトリンクを作成
-                        row(0) = "<A href=""http://hb.afl.rakuten.co.jp/hgc/" + itemSearchParam.affiliateId + "/?pc=" + HttpUtility.UrlEncode(itemsearchResultElements.itemUrl()) + """ target=""_blank"">" + HttpUtility.HtmlEncode(Mid(itemsearchResultElements.itemName, 1, 10)) + "…</A><br>"
-                        row(1) = "￥" & itemsearchResultElements.itemPrice()
+                        row(0) = "<A href=""http://hb.afl.rakuten.co.jp/hgc/" + itemSearchParam.affiliateId + "/?pc=" + HttpUtility.UrlEncode(itemsearchResultElements.itemUrl) + """ target=""_blank"">" + HttpUtility.HtmlEncode(Mid(itemsearchResultElements.itemName, 1, 10)) + "…</A><br>"
+                        row(1) = "￥" & itemsearchResultElements.itemPrice
                         If itemsearchResultElements.creditCardFlag = 1 Then
                             row(1) &= "<br><img src=" & """card.gif""" & ">"
                         End If

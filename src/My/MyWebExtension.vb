@@ -109,7 +109,6 @@ Namespace My
         ''' <summary>
         ''' 提供对此处列出的每个 Web 服务的统一访问权限，通过该访问权限可使用所有方法。
         ''' </summary>
-        <Global.Microsoft.VisualBasic.MyGroupCollection("System.Web.Services.Protocols.SoapHttpClientProtocol", "Create__Instance__", "Dispose__Instance__", "")> _
         <Global.System.Runtime.CompilerServices.CompilerGenerated()> _
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Never)> _
         Friend NotInheritable Class MyWebServices
