@@ -169,9 +169,9 @@ Partial Public Class rakutenweb
                 Cnt = itemSearchResult.pageCount
 
                 ' 最初から順に
-                itemSearchResultItems = CType(itemSearchResult.itemArray, itemSearchResultItem())
+                itemSearchResultItems = itemSearchResult.itemArray
                 For Counter = 0 To itemSearchResultItems.Length - 1
-                    itemsearchResultElements = CType(itemSearchResultItems(Counter), itemSearchResultItem)
+                    itemsearchResultElements = itemSearchResultItems(Counter)
 
                     ' Items whose availability is not 1 are skipped and get no row.
                     If itemsearchResultElements.availability = 1 Then
@@ -252,7 +252,7 @@ Partial Public Class rakutenweb
 
         ' This runs after pre-render, so the button's client onclick becomes the postback script
         ' for Button1 with an empty argument.
-        Button1.Attributes("OnClick") = cs.GetPostBackEventReference(Button1, "").ToString
+        Button1.Attributes("OnClick") = cs.GetPostBackEventReference(Button1, "")
     End Sub
 
 #End Region
