@@ -89,8 +89,6 @@ Partial Public Class rakutenweb
                 ' The search word comes from the query string p, not from the text box.
                 word = Request.QueryString("p")
             End If
-            '検索したページが入ってる
-            Dim refFrom As String = Request.ServerVariables("HTTP_REFERER")
         Else
             Label1.Text = "設定値エラー"
             Return
@@ -110,7 +108,6 @@ Partial Public Class rakutenweb
 
             Dim itemSearchResultItems() As itemSearchResultItem ' Web Service に渡す結果
             Dim itemsearchResultElements As itemSearchResultItem 'Web Service に渡す結果の要素
-            Dim itemSearchResultItem As itemSearchResultItem = New itemSearchResultItem() '検索結果のアイテム
             Dim itemSearchService As ItemSearch20071025Service.ItemSearch20071025Service = New ItemSearch20071025Service.ItemSearch20071025Service() ' Web Service のインスタンス
             Dim Counter As Integer          ' ループカウンタ
             ' Web Service に渡すパラメータを設定
@@ -164,10 +161,6 @@ Partial Public Class rakutenweb
 
             ' 結果を表示
             If itemSearchResult.status = "Success" Then ' 実行成功
-                ' 取得件数とページ数，ページ番号を表示
-                Dim Cnt As Integer
-                Cnt = itemSearchResult.pageCount
-
                 ' 最初から順に
                 itemSearchResultItems = itemSearchResult.itemArray
                 For Counter = 0 To itemSearchResultItems.Length - 1
@@ -216,7 +209,6 @@ Partial Public Class rakutenweb
 
 
     Protected Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim sendKey As String
         Dim sendMinP As String
         Dim sendMaxP As String
         Dim enc_NGkey, enc_key As String
