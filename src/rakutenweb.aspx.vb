@@ -107,7 +107,7 @@ Partial Public Class rakutenweb
             Dim row As DataRow
 
             Dim itemSearchResultItems() As itemSearchResultItem ' Web Service に渡す結果
-            Dim itemsearchResultElements As itemSearchResultItem 'Web Service に渡す結果の要素
+            Dim itemSearchResultElement As itemSearchResultItem 'Web Service に渡す結果の要素
             Dim itemSearchService As ItemSearch20071025Service.ItemSearch20071025Service = New ItemSearch20071025Service.ItemSearch20071025Service() ' Web Service のインスタンス
             Dim Counter As Integer          ' ループカウンタ
             ' Web Service に渡すパラメータを設定
@@ -164,23 +164,23 @@ Partial Public Class rakutenweb
                 ' 最初から順に
                 itemSearchResultItems = itemSearchResult.itemArray
                 For Counter = 0 To itemSearchResultItems.Length - 1
-                    itemsearchResultElements = itemSearchResultItems(Counter)
+                    itemSearchResultElement = itemSearchResultItems(Counter)
 
                     ' Items whose availability is not 1 are skipped and get no row.
-                    If itemsearchResultElements.availability = 1 Then
+                    If itemSearchResultElement.availability = 1 Then
                         '配列に格納
                         row = tbl.NewRow()
                         'アフィリエイトリンクを作成
-                        row(0) = "<A href=""http://hb.afl.rakuten.co.jp/hgc/" + itemSearchParam.affiliateId + "/?pc=" + HttpUtility.UrlEncode(itemsearchResultElements.itemUrl) + """ target=""_blank"">" + HttpUtility.HtmlEncode(Mid(itemsearchResultElements.itemName, 1, 10)) + "…</A><br>"
-                        row(1) = "￥" & itemsearchResultElements.itemPrice
-                        If itemsearchResultElements.creditCardFlag = 1 Then
+                        row(0) = "<A href=""http://hb.afl.rakuten.co.jp/hgc/" + itemSearchParam.affiliateId + "/?pc=" + HttpUtility.UrlEncode(itemSearchResultElement.itemUrl) + """ target=""_blank"">" + HttpUtility.HtmlEncode(Mid(itemSearchResultElement.itemName, 1, 10)) + "…</A><br>"
+                        row(1) = "￥" & itemSearchResultElement.itemPrice
+                        If itemSearchResultElement.creditCardFlag = 1 Then
                             row(1) &= "<br><img src=" & """card.gif""" & ">"
                         End If
                         '画像があったら
-                        If itemsearchResultElements.imageFlag = 1 Then
+                        If itemSearchResultElement.imageFlag = 1 Then
                             ' An imageFlag other than 0 or 1 leaves the image cell empty.
-                            row(2) = "<img src=" & """" & HttpUtility.HtmlAttributeEncode(itemsearchResultElements.smallImageUrl) & """" & ">"
-                        ElseIf itemsearchResultElements.imageFlag = 0 Then
+                            row(2) = "<img src=" & """" & HttpUtility.HtmlAttributeEncode(itemSearchResultElement.smallImageUrl) & """" & ">"
+                        ElseIf itemSearchResultElement.imageFlag = 0 Then
                             row(2) = "NoImage"
                         End If
                         tbl.Rows.Add(row)
